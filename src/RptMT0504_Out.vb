@@ -16,7 +16,7 @@ Public Class RptMT0504_Out
     ''' <summary>
     ''' Shading counter for detail lines: even prints White, odd prints WhiteSmoke.
     ''' </summary>
-    Private i As Integer = 1
+    Private mintShadeCount As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -402,8 +402,9 @@ End Sub
         Me.Fields.Add("URKEI")
         Me.Fields.Add("DKEI")
 
-        ' Counters restart for this run. i starts at 1 in its declaration and is set to 0 here.
-        i = 0
+        ' Counters restart for this run. mintShadeCount starts at 1 in its declaration and is set
+        ' to 0 here.
+        mintShadeCount = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -424,7 +425,7 @@ End Sub
     '　処理概要：FetchDataイベント
     '　　　引数：eArgs.EOF（I) True:終わり　False：続く
     '**********************************************************************************
-    Private Sub RptMt0504_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub RptMt0504_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         Dim intI_COL As Integer
         Dim intCOLMAX As Integer = gDBTableM.Columns.Count
         Dim blnRC As Boolean
@@ -589,9 +590,9 @@ End Sub
                               "(伝票番号：" & Me.lblDENP.Text & ")" & _
                               "(区分：" & Me.lblKUBNNM.Text & ")")
 
-        ' i is 0 at the start of each slip, so the first line of every slip is White and lines
-        ' alternate from there.
-        If i Mod 2 = 0 Then
+        ' mintShadeCount is 0 at the start of each slip, so the first line of every slip is White
+        ' and lines alternate from there.
+        If mintShadeCount Mod 2 = 0 Then
             'White
             Me.Detail.BackColor = System.Drawing.Color.White
         Else
@@ -599,7 +600,7 @@ End Sub
             Me.Detail.BackColor = System.Drawing.Color.WhiteSmoke
         End If
 
-        i = i + 1
+        mintShadeCount = mintShadeCount + 1
 
         Dim ary(1) As Object
         Dim aryT(6) As Object
@@ -1142,7 +1143,7 @@ End Sub
     ''' Restarts the shading count at each slip header so every slip begins White.
     ''' </summary>
     Private Sub GrpHDENP_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHDENP.Format
-        i = 0
+        mintShadeCount = 0
     End Sub
 
 
@@ -1150,13 +1151,13 @@ End Sub
     ''' Resets the shading count after each slip.
     ''' </summary>
     Private Sub GrpFDENP_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFDENP.Format
-        i = 0
+        mintShadeCount = 0
     End Sub
 
     ''' <summary>
     ''' Resets the shading count after each store, so the next store's first slip starts White.
     ''' </summary>
     Private Sub GrpFTENPO_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFTENPO.Format
-        i = 0
+        mintShadeCount = 0
     End Sub
 End Class
