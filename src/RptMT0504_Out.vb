@@ -426,12 +426,8 @@ End Sub
     '　　　引数：eArgs.EOF（I) True:終わり　False：続く
     '**********************************************************************************
     Private Sub RptMt0504_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
-        Dim intI_COL As Integer
-        Dim intCOLMAX As Integer = gDBTableM.Columns.Count
-        Dim blnRC As Boolean
         Dim ary(0) As Object
         Dim aryB(0) As Object
-        Dim intCount As Integer = 0
         Dim row_S As DataRow
 
         ' True while rows remain. With mintDitailMax 3, rows 0, 1 and 2 are read and the fourth
@@ -535,8 +531,7 @@ End Sub
                     ' values here, and a value that does not fit the target type throws.
                     .mudtSYOHN(0).mintTENPO = mRow_M("TENPO")
                     .mudtSYOHN(0).mlngCD = mRow_M("JAN")
-                    blnRC = gobjSyohn.fnc商品_get
-                    If blnRC = True Then
+                    If gobjSyohn.fnc商品_get = True Then
                         '取得した名称をセット
                         Me.Fields("NM").Value = .mudtSYOHN(0).mstrNM
                     Else
@@ -602,7 +597,6 @@ End Sub
 
         mintShadeCount = mintShadeCount + 1
 
-        Dim ary(1) As Object
         Dim aryT(6) As Object
         Dim row_T As DataRow
 
@@ -734,11 +728,9 @@ End Sub
     ''' </summary>
     Private Sub sub検索条件設定処理()
 
-        Dim Index As Integer
         Dim LstIndex As Integer
 
-        For Index = 1 To 30
-            LstIndex = Index
+        For LstIndex = 1 To 30
             ' Only the mintIndex values listed below fill a slot; every other value is passed over
             ' without effect.
             Select Case gudt項目Data(LstIndex).mintIndex
